@@ -195,6 +195,9 @@ Partial Public Class AddServer
         End If
     End Sub
 
+    Private Sub AddServer_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    End Sub
+
     Private Sub btn_CANCEL_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btn_CANCEL.Click
         ' btn_CANCEL also carries DialogResult.Cancel, so under ShowDialog the form closes after
         ' this handler. Save has no DialogResult, so closing after Accepted is up to the caller.

@@ -11,8 +11,8 @@ Public Class IPBOX
     ''' Indexed 1 to 4 directly by the key handling and by ValidateIP, outside any Try, so both need
     ''' an upper bound of at least 4 before those run.
     ''' </summary>
-    Private lng_OCTET_MAX() As Long
-    Private lng_OCTET_MIN() As Long
+    Private lng_OCTET_MAX() As Long = {255, 255, 255, 255, 255}
+    Private lng_OCTET_MIN(4) As Long
 
 #Region "PROPERTIES"
 

@@ -1322,6 +1322,12 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
 
 
     End Sub
+    Private Sub btn_UPGRADE_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        EnableControls(False, False)
+        DownloadUpgrade = New cls_DOWNLOAD_UPGRADE(mstr_NEW_UPGRADE_URL, mstr_NEW_FILENAME)
+        Dim obj_THREAD As New System.Threading.Thread(AddressOf DownloadUpgrade.DownloadNewQuicklauncher)
+        obj_THREAD.Start()
+    End Sub
     Private Sub DownloadUpgrade_DownloadComplete() Handles DownloadUpgrade.DownloadComplete
         Upgrade()
     End Sub
