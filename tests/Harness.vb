@@ -51,8 +51,58 @@ Public MustInherit Class FormTest
         Return True
     End Function
 
+    ''' <summary>Runs the action from the message loop on the first shown form of type T (and type name), e.g. a modal dialog.</summary>
+    Protected Sub WhenShown(Of T As Form)(ByVal action As Action(Of T), Optional ByVal str_TYPE_NAME As String = Nothing)
+        Dim tmr_WAIT As New Timer With {.Interval = 50}
+        AddHandler tmr_WAIT.Tick, Sub()
+                                      Dim obj_SHOWN As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso (str_TYPE_NAME Is Nothing OrElse f.GetType().Name = str_TYPE_NAME))
+                                      If obj_SHOWN Is Nothing Then Exit Sub
+                                      tmr_WAIT.Dispose()
+                                      action(obj_SHOWN)
+                                  End Sub
+        tmr_WAIT.Start()
+    End Sub
+
+    ''' <summary>Closes the next message box once it is shown and hands on its text.</summary>
+    Protected Sub WhenMessage(ByVal action As Action(Of String))
+        WhenShown(Of Form)(Sub(f)
+                               f.Close()
+                               action(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                           End Sub, "MessageBoxForm")
+    End Sub
+
+    Protected Shared Sub Click(ByVal obj_CONTROL As Control)
+        obj_CONTROL.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(obj_CONTROL, {EventArgs.Empty})
+    End Sub
+
+    ''' <summary>
+    ''' Types the text (vbCr for Enter) into whichever box of the container has the focus, key by key,
+    ''' through the box's own message handling: the X server here has no window manager, so SendKeys
+    ''' reaches no window.
+    ''' </summary>
+    Protected Shared Sub Type(ByVal obj_CONTAINER As Control, ByVal str_TEXT As String)
+        Dim obj_WNDPROC As Reflection.MethodInfo = GetType(Control).GetMethod("WndProc", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance)
+        For Each chr_KEY As Char In str_TEXT
+            Dim obj_BOX As Control = obj_CONTAINER.Controls.Cast(Of Control).Single(Function(c) c.Focused)
+            Dim int_KEY As Integer = If(chr_KEY = "."c, Keys.OemPeriod, AscW(Char.ToUpper(chr_KEY)))
+            For Each obj_MESSAGE As Message In {Message.Create(obj_BOX.Handle, &H100, New IntPtr(int_KEY), IntPtr.Zero),
+                                                 Message.Create(obj_BOX.Handle, &H102, New IntPtr(AscW(chr_KEY)), IntPtr.Zero),
+                                                 Message.Create(obj_BOX.Handle, &H101, New IntPtr(int_KEY), IntPtr.Zero)}
+                If Not obj_BOX.PreProcessMessage(obj_MESSAGE) Then obj_WNDPROC.Invoke(obj_BOX, New Object() {obj_MESSAGE})
+            Next
+            Application.DoEvents()
+        Next
+    End Sub
+
+    Protected Function Favorites() As String
+        Dim str_FILE As String = Path.Combine(Folder, "FavoriteServers.xml")
+        Return If(File.Exists(str_FILE), File.ReadAllText(str_FILE), Nothing)
+    End Function
+
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
-        If Form IsNot Nothing Then Form.Dispose()
+        For Each obj_FORM As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            obj_FORM.Dispose()
+        Next
         For Each str_FILE As String In {"FavoriteServers.xml", "xnews.xml"}
             File.Delete(Path.Combine(Folder, str_FILE))
         Next
