@@ -10,6 +10,9 @@ Public MustInherit Class FormTest
     Implements IDisposable
 
     Protected Shared ReadOnly Folder As String = Application.StartupPath
+    ''' <summary>Spelled as the program spells it: Mono keeps one cached key for each spelling.</summary>
+    Private Const COD2_KEY As String = "SOFTWARE\\Activision\\Call of Duty 2"
+    Private ReadOnly lst_TIMERS As New List(Of Timer)
     Protected Form As frm_MAIN
 
     Shared Sub New()
@@ -19,8 +22,23 @@ Public MustInherit Class FormTest
         Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:9")
     End Sub
 
+    Protected Function GetCoD2(ByVal str_NAME As String) As String
+        Using obj_KEY As RegistryKey = Registry.LocalMachine.OpenSubKey(COD2_KEY)
+            Return If(obj_KEY Is Nothing, Nothing, obj_KEY.GetValue(str_NAME))
+        End Using
+    End Function
+
+    ''' <summary>Writes each file ("relative\path=text") under the folder.</summary>
+    Protected Shared Sub WriteFiles(ByVal str_FOLDER As String, ByVal ParamArray files() As String)
+        For Each str_FILE As String In files
+            Dim str_PATH As String = Path.Combine(str_FOLDER, str_FILE.Split("="c)(0))
+            Directory.CreateDirectory(Path.GetDirectoryName(str_PATH))
+            File.WriteAllText(str_PATH, str_FILE.Split("="c)(1))
+        Next
+    End Sub
+
     Protected Sub SetCoD2(ByVal str_NAME As String, ByVal str_VALUE As String)
-        Using obj_KEY As RegistryKey = Registry.LocalMachine.CreateSubKey("SOFTWARE\Activision\Call of Duty 2")
+        Using obj_KEY As RegistryKey = Registry.LocalMachine.CreateSubKey(COD2_KEY)
             obj_KEY.SetValue(str_NAME, str_VALUE)
         End Using
     End Sub
@@ -54,6 +72,7 @@ Public MustInherit Class FormTest
     ''' <summary>Runs the action from the message loop on the first shown form of type T (and type name), e.g. a modal dialog.</summary>
     Protected Sub WhenShown(Of T As Form)(ByVal action As Action(Of T), Optional ByVal str_TYPE_NAME As String = Nothing)
         Dim tmr_WAIT As New Timer With {.Interval = 50}
+        lst_TIMERS.Add(tmr_WAIT)
         AddHandler tmr_WAIT.Tick, Sub()
                                       Dim obj_SHOWN As T = Application.OpenForms.OfType(Of T)().FirstOrDefault(Function(f) f.Visible AndAlso (str_TYPE_NAME Is Nothing OrElse f.GetType().Name = str_TYPE_NAME))
                                       If obj_SHOWN Is Nothing Then Exit Sub
@@ -100,11 +119,20 @@ Public MustInherit Class FormTest
     End Function
 
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
+        lst_TIMERS.ForEach(Sub(t) t.Dispose())
         For Each obj_FORM As Form In Application.OpenForms.Cast(Of Form).ToArray()
             obj_FORM.Dispose()
         Next
         For Each str_FILE As String In {"FavoriteServers.xml", "xnews.xml"}
             File.Delete(Path.Combine(Folder, str_FILE))
         Next
+        For Each str_FOLDER As String In {"CoD1.3", "CoD1.0"}
+            If Directory.Exists(Path.Combine(Folder, str_FOLDER)) Then Directory.Delete(Path.Combine(Folder, str_FOLDER), True)
+        Next
+        Using obj_KEY As RegistryKey = Registry.LocalMachine.CreateSubKey(COD2_KEY)
+            For Each str_VALUE As String In obj_KEY.GetValueNames()
+                obj_KEY.DeleteValue(str_VALUE)
+            Next
+        End Using
     End Sub
 End Class
