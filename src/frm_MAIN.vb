@@ -35,7 +35,7 @@ Public Class frm_MAIN
     Private LogFile As System.Diagnostics.Process
 
     Public Declare Function api_SHOW_WINDOW Lib "user32" Alias "ShowWindow" (ByVal hWnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
-    Private Declare Function api_SHELL_EXECUTE Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hWnd As Integer, ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
+    Private Declare Function api_SHELL_EXECUTE Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hWnd As Integer, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
     Private Const SW_NORMAL As Integer = 1
     Private Const SW_MAXIMIZE As Integer = 3
     Public Declare Function api_SET_PARENT Lib "user32" Alias "SetParent" (ByVal hWndChild As Integer, ByVal hWndNewParent As Integer) As Integer
@@ -127,7 +127,7 @@ Public Class frm_MAIN
                         str_LOCATION = LCase(str_LOCATION)
                         str_MOVIES_DIR = LCase(str_LOCATION) & "\mods\bf2\Movies"
                         If File.Exists(str_MOVIES_DIR & "\Dice.bik") Then
-                            Rename(str_MOVIES_DIR & "\dice.bik", str_MOVIES_DIR & "\Quicklaunch_dice.bik")
+                            Rename(str_MOVIES_DIR & "\Dice.bik", str_MOVIES_DIR & "\Quicklaunch_dice.bik")
                         End If
                         If File.Exists(str_MOVIES_DIR & "\EA.bik") Then
                             Rename(str_MOVIES_DIR & "\EA.bik", str_MOVIES_DIR & "\Quicklaunch_EA.bik")

@@ -13,6 +13,7 @@ Public MustInherit Class FormTest
     ''' <summary>Spelled as the program spells it: Mono keeps one cached key for each spelling.</summary>
     Private Const COD2_KEY As String = "SOFTWARE\\Activision\\Call of Duty 2"
     Private ReadOnly lst_TIMERS As New List(Of Timer)
+    Private ReadOnly lst_UNEXPECTED As New List(Of String)
     Protected Form As frm_MAIN
 
     Shared Sub New()
@@ -38,7 +39,11 @@ Public MustInherit Class FormTest
     End Sub
 
     Protected Sub SetCoD2(ByVal str_NAME As String, ByVal str_VALUE As String)
-        Using obj_KEY As RegistryKey = Registry.LocalMachine.CreateSubKey(COD2_KEY)
+        SetRegistry(Registry.LocalMachine, COD2_KEY, str_NAME, str_VALUE)
+    End Sub
+
+    Protected Shared Sub SetRegistry(ByVal obj_ROOT As RegistryKey, ByVal str_KEY As String, ByVal str_NAME As String, ByVal str_VALUE As String)
+        Using obj_KEY As RegistryKey = obj_ROOT.CreateSubKey(str_KEY)
             obj_KEY.SetValue(str_NAME, str_VALUE)
         End Using
     End Sub
@@ -52,7 +57,20 @@ Public MustInherit Class FormTest
         File.WriteAllText(Path.Combine(Folder, "FavoriteServers.xml"), str_XML & "</FavoriteServers>")
     End Sub
 
+    ''' <summary>
+    ''' Starts the main form. A message box that no test step waits for is closed after a few seconds
+    ''' and fails the test, so that it cannot block the run.
+    ''' </summary>
     Protected Sub StartForm()
+        Dim lst_SEEN As New List(Of Form)
+        Dim tmr_WATCH As New Timer With {.Interval = 2000}
+        lst_TIMERS.Add(tmr_WATCH)
+        AddHandler tmr_WATCH.Tick, Sub()
+                                       For Each obj_BOX As Form In Application.OpenForms.Cast(Of Form).Where(Function(f) f.GetType().Name = "MessageBoxForm" AndAlso f.Visible).ToArray()
+                                           If lst_SEEN.Contains(obj_BOX) Then lst_UNEXPECTED.Add(MessageText(obj_BOX)) : obj_BOX.Close() Else lst_SEEN.Add(obj_BOX)
+                                       Next
+                                   End Sub
+        tmr_WATCH.Start()
         Form = New frm_MAIN
         Form.Show()
         Application.DoEvents()
@@ -86,9 +104,13 @@ Public MustInherit Class FormTest
     Protected Sub WhenMessage(ByVal action As Action(Of String))
         WhenShown(Of Form)(Sub(f)
                                f.Close()
-                               action(CStr(f.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(f)))
+                               action(MessageText(f))
                            End Sub, "MessageBoxForm")
     End Sub
+
+    Private Shared Function MessageText(ByVal obj_BOX As Form) As String
+        Return CStr(obj_BOX.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(obj_BOX))
+    End Function
 
     Protected Shared Sub Click(ByVal obj_CONTROL As Control)
         obj_CONTROL.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(obj_CONTROL, {EventArgs.Empty})
@@ -134,5 +156,6 @@ Public MustInherit Class FormTest
                 obj_KEY.DeleteValue(str_VALUE)
             Next
         End Using
+        Assert.Empty(lst_UNEXPECTED)
     End Sub
 End Class
