@@ -28,7 +28,7 @@ Public Class cls_DOWNLOAD_UPGRADE
         End If
 
         Try
-            Dim str_TEMP_DIR As String = System.IO.Path.GetFullPath(Application.StartupPath & "\temp\")
+            Dim str_TEMP_DIR As String = System.IO.Path.GetFullPath(Application.StartupPath & "\Temp\")
             Dim str_TARGET As String = System.IO.Path.GetFullPath(str_TEMP_DIR & mstr_FILE_NAME)
 
             If str_TARGET.Length <= str_TEMP_DIR.Length OrElse _

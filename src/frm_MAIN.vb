@@ -1215,8 +1215,8 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
                                                     str_VERSION = str_VERSION_TEMP.Split(".")
                                                     If UBound(str_VERSION) = 2 Then
                                                         obj_VERSION_XML_2 = New System.Version(CInt(str_VERSION(0)), CInt(str_VERSION(1)), CInt(str_VERSION(2)))
-                                                        mbln_NEW_VERSION = obj_VERSION_XML_1.CompareTo(obj_VERSION_XML_2) > 0 And mstr_NEW_VERSION <> ""
                                                         mstr_NEW_VERSION = .Value
+                                                        mbln_NEW_VERSION = obj_VERSION_XML_1.CompareTo(obj_VERSION_XML_2) > 0 And mstr_NEW_VERSION <> ""
 
                                                     Else
                                                         mbln_NEW_VERSION = False
@@ -1328,7 +1328,7 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
         Dim obj_THREAD As New System.Threading.Thread(AddressOf DownloadUpgrade.DownloadNewQuicklauncher)
         obj_THREAD.Start()
     End Sub
-    Private Sub DownloadUpgrade_DownloadComplete() Handles DownloadUpgrade.DownloadComplete
+    Private Sub DownloadUpgrade_DownloadComplete() Handles DownloadUpgrade.DownloadComplete, DownloadUpgrade.DownloadError
         Upgrade()
     End Sub
     Private Sub Upgrade()
@@ -1337,7 +1337,7 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
 
             If File.Exists(Application.StartupPath & "\Temp\" & mstr_NEW_FILENAME) Then
                 Unzip(Application.StartupPath & "\Temp\" & mstr_NEW_FILENAME, Application.StartupPath & "\Temp\")
-                If File.Exists(Application.StartupPath & "\temp\setup.exe") Then
+                If File.Exists(Application.StartupPath & "\Temp\Setup.exe") Then
                     api_SHELL_EXECUTE(0, Nothing, "Setup.exe", "", Application.StartupPath & "\temp\", SW_NORMAL)
                     End
                 Else

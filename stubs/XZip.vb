@@ -1,5 +1,5 @@
 ' Stand-in for the XZip library, an outside unzip component that no package registry serves.
-' It hands the work on to the framework's System.IO.Compression.
+' It hands the work on to the framework's System.IO.Compression, reading its folder as a Windows path.
 Imports System.IO
 Imports System.IO.Compression
 
@@ -9,7 +9,7 @@ Namespace Global.XZip
         Public Sub UnPack(ByVal Source As String, ByVal DestFolder As String, ByVal Password As String)
             Using obj_ARCHIVE As ZipArchive = ZipFile.OpenRead(Source)
                 For Each obj_ENTRY As ZipArchiveEntry In obj_ARCHIVE.Entries
-                    Dim str_TARGET As String = Path.Combine(DestFolder, obj_ENTRY.FullName)
+                    Dim str_TARGET As String = Path.Combine(DestFolder.Replace("\"c, Path.DirectorySeparatorChar), obj_ENTRY.FullName)
                     Directory.CreateDirectory(Path.GetDirectoryName(str_TARGET))
                     If obj_ENTRY.Name <> "" Then obj_ENTRY.ExtractToFile(str_TARGET, True)
                 Next

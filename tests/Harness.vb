@@ -20,7 +20,28 @@ Public MustInherit Class FormTest
         Dim str_REGISTRY As String = Path.Combine(Path.GetTempPath(), "moonlauncher-tests-registry")
         If Directory.Exists(str_REGISTRY) Then Directory.Delete(str_REGISTRY, True)
         Environment.SetEnvironmentVariable("MONO_REGISTRY_PATH", str_REGISTRY)
-        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:9")
+        Dim obj_PROBE As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, 0)
+        obj_PROBE.Start()
+        int_WEB_PORT = CType(obj_PROBE.LocalEndpoint, Net.IPEndPoint).Port
+        obj_PROBE.Stop()
+        Environment.SetEnvironmentVariable("http_proxy", "http://127.0.0.1:" & int_WEB_PORT)
+    End Sub
+
+    ''' <summary>The web stand-in's port: the program reaches the web through it as its proxy. Nothing listens there until a test starts the stand-in.</summary>
+    Protected Shared ReadOnly int_WEB_PORT As Integer
+    Protected ReadOnly str_WEB As String = Path.Combine(Path.GetTempPath(), "moonlauncher-web-" & Guid.NewGuid().ToString("N"))
+    Private obj_WEB As Net.Sockets.TcpListener
+
+    ''' <summary>Starts the web stand-in on the files that WriteFiles put into str_WEB.</summary>
+    Protected Sub StartWeb()
+        obj_WEB = New Net.Sockets.TcpListener(Net.IPAddress.Loopback, int_WEB_PORT)
+        Dim obj_THREAD As New Threading.Thread(Sub() WebStandIn.WebStandIn.Serve(obj_WEB, str_WEB)) With {.IsBackground = True}
+        obj_THREAD.Start()
+        PumpUntil(Function() obj_WEB.Server.IsBound)
+    End Sub
+
+    Protected Sub StopWeb()
+        If obj_WEB IsNot Nothing Then obj_WEB.Stop()
     End Sub
 
     Protected Function GetCoD2(ByVal str_NAME As String) As String
@@ -32,9 +53,10 @@ Public MustInherit Class FormTest
     ''' <summary>Writes each file ("relative\path=text") under the folder.</summary>
     Protected Shared Sub WriteFiles(ByVal str_FOLDER As String, ByVal ParamArray files() As String)
         For Each str_FILE As String In files
-            Dim str_PATH As String = Path.Combine(str_FOLDER, str_FILE.Split("="c)(0))
+            Dim int_AT As Integer = str_FILE.IndexOf("="c)
+            Dim str_PATH As String = Path.Combine(str_FOLDER, str_FILE.Substring(0, int_AT))
             Directory.CreateDirectory(Path.GetDirectoryName(str_PATH))
-            File.WriteAllText(str_PATH, str_FILE.Split("="c)(1))
+            File.WriteAllText(str_PATH, str_FILE.Substring(int_AT + 1))
         Next
     End Sub
 
@@ -48,13 +70,19 @@ Public MustInherit Class FormTest
         End Using
     End Sub
 
-    ''' <summary>Each server as "name|game|ip|port|password".</summary>
-    Protected Sub WriteFavorites(ByVal ParamArray servers() As String)
-        Dim str_XML As String = "<FavoriteServers>"
+    ''' <summary>Each server as "name|game|ip|port|password[|username|True for a moon server]".</summary>
+    Protected Shared Function ServersXml(ByVal str_ROOT As String, ByVal servers() As String) As String
+        Dim str_XML As String = "<" & str_ROOT & ">"
         For Each str_SERVER As String In servers
-            str_XML &= String.Format("<SERVER SERVERNAME=""{0}""><GAME>{1}</GAME><IPADDRESS>{2}</IPADDRESS><PORT>{3}</PORT><PASSWORD>{4}</PASSWORD><USERNAME /><USERPASSWORD /><MOONSERVER>False</MOONSERVER></SERVER>", str_SERVER.Split("|"c))
+            Dim str_PART() As String = (str_SERVER & "||").Split("|"c)
+            str_XML &= String.Format("<SERVER SERVERNAME=""{0}""><GAME>{1}</GAME><IPADDRESS>{2}</IPADDRESS><PORT>{3}</PORT><PASSWORD>{4}</PASSWORD><USERNAME>{5}</USERNAME><USERPASSWORD /><MOONSERVER>{6}</MOONSERVER></SERVER>",
+                                     str_PART(0), str_PART(1), str_PART(2), str_PART(3), str_PART(4), str_PART(5), str_PART(6) = "True")
         Next
-        File.WriteAllText(Path.Combine(Folder, "FavoriteServers.xml"), str_XML & "</FavoriteServers>")
+        Return str_XML & "</" & str_ROOT & ">"
+    End Function
+
+    Protected Sub WriteFavorites(ByVal ParamArray servers() As String)
+        File.WriteAllText(Path.Combine(Folder, "FavoriteServers.xml"), ServersXml("FavoriteServers", servers))
     End Sub
 
     ''' <summary>
@@ -142,13 +170,15 @@ Public MustInherit Class FormTest
 
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
         lst_TIMERS.ForEach(Sub(t) t.Dispose())
+        StopWeb()
+        If Directory.Exists(str_WEB) Then Directory.Delete(str_WEB, True)
         For Each obj_FORM As Form In Application.OpenForms.Cast(Of Form).ToArray()
             obj_FORM.Dispose()
         Next
         For Each str_FILE As String In {"FavoriteServers.xml", "xnews.xml"}
             File.Delete(Path.Combine(Folder, str_FILE))
         Next
-        For Each str_FOLDER As String In {"CoD1.3", "CoD1.0"}
+        For Each str_FOLDER As String In {"CoD1.3", "CoD1.0", "Temp"}
             If Directory.Exists(Path.Combine(Folder, str_FOLDER)) Then Directory.Delete(Path.Combine(Folder, str_FOLDER), True)
         Next
         Using obj_KEY As RegistryKey = Registry.LocalMachine.CreateSubKey(COD2_KEY)
