@@ -140,8 +140,9 @@ Public MustInherit Class FormTest
         Return CStr(obj_BOX.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(obj_BOX))
     End Function
 
-    Protected Shared Sub Click(ByVal obj_CONTROL As Control)
-        obj_CONTROL.GetType().GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(obj_CONTROL, {EventArgs.Empty})
+    ''' <summary>Raises an event as the pointer would, e.g. Raise(pic, "OnMouseEnter").</summary>
+    Protected Shared Sub Raise(ByVal obj_TARGET As Object, ByVal str_METHOD As String)
+        obj_TARGET.GetType().GetMethod(str_METHOD, Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance, Nothing, {GetType(EventArgs)}, Nothing).Invoke(obj_TARGET, {EventArgs.Empty})
     End Sub
 
     ''' <summary>
@@ -175,7 +176,7 @@ Public MustInherit Class FormTest
         For Each obj_FORM As Form In Application.OpenForms.Cast(Of Form).ToArray()
             obj_FORM.Dispose()
         Next
-        For Each str_FILE As String In {"FavoriteServers.xml", "xnews.xml"}
+        For Each str_FILE As String In {"FavoriteServers.xml", "xnews.xml", "release.txt"}
             File.Delete(Path.Combine(Folder, str_FILE))
         Next
         For Each str_FOLDER As String In {"CoD1.3", "CoD1.0", "Temp"}

@@ -18,7 +18,7 @@ Public Class ServerListTests
                                 End Sub)
         Form.btn_ADD.PerformClick()
         WhenShown(Of AddServer)(Sub(d)
-                                    Click(d.pic_BF2)
+                                    Raise(d.pic_BF2, "OnClick")
                                     Assert.True(d.radio_BF2.Checked)
                                     Assert.Equal("16567", d.txt_GAME_PORT.Text)
                                     Fill(d, "Bravo", "10.0.0.2")

@@ -100,7 +100,7 @@ Public Class WebTests
         WriteUpgradeZip("Setup.exe=echo ""$0"" > ""$0.ran""")
         StartWeb()
         Try
-            Using obj_DRIVER As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(str_PROGRAM, "UpgradeDriver.exe") & """") With {.UseShellExecute = False})
+            Using obj_DRIVER As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(str_PROGRAM, "FormDriver.exe") & """") With {.UseShellExecute = False})
                 Dim bln_ENDED As Boolean = PumpUntil(Function() obj_DRIVER.HasExited, 30)
                 If Not bln_ENDED Then obj_DRIVER.Kill()
                 Assert.True(bln_ENDED)

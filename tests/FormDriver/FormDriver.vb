@@ -3,15 +3,17 @@ Imports System.Windows.Forms
 Imports MoonLauncher
 
 ''' <summary>
-''' Test helper: runs the program's main form in a process of its own, since an upgrade ends the
-''' process (End). It checks the moon servers through the tray menu's "Update Moon Servers", then
-''' presses the upgrade button once it shows.
+''' Test helper: runs the program's main form in a process of its own, for what a test can't do in
+''' its own process (the command line; an upgrade ends the process with End). It prints the window
+''' state once the form is shown, checks the moon servers through the tray menu's "Update Moon
+''' Servers", then presses the upgrade button once it shows.
 ''' </summary>
-Module UpgradeDriver
+Module FormDriver
     Sub Main()
         Dim obj_FORM As New frm_MAIN
         Dim tmr_WAIT As New Timer With {.Interval = 100}
         AddHandler obj_FORM.Shown, Sub()
+                                       Console.WriteLine(obj_FORM.WindowState.ToString())
                                        obj_FORM.NotifyIcon1.ContextMenu.MenuItems.Cast(Of MenuItem).Single(Function(m) m.Text = "Update Moon Servers").PerformClick()
                                        tmr_WAIT.Start()
                                    End Sub
