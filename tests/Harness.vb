@@ -50,7 +50,7 @@ Public MustInherit Class FormTest
         End Using
     End Function
 
-    ''' <summary>Writes each file ("relative\path=text") under the folder.</summary>
+    ''' <summary>Writes each file ("relative/path=text") under the folder.</summary>
     Protected Shared Sub WriteFiles(ByVal str_FOLDER As String, ByVal ParamArray files() As String)
         For Each str_FILE As String In files
             Dim int_AT As Integer = str_FILE.IndexOf("="c)
