@@ -30,7 +30,16 @@ Public MustInherit Class FormTest
     ''' <summary>The web stand-in's port: the program reaches the web through it as its proxy. Nothing listens there until a test starts the stand-in.</summary>
     Protected Shared ReadOnly int_WEB_PORT As Integer
     Protected ReadOnly str_WEB As String = Path.Combine(Path.GetTempPath(), "moonlauncher-web-" & Guid.NewGuid().ToString("N"))
+    ''' <summary>A game's folder of the test's own, removed after it.</summary>
+    Protected ReadOnly str_GAME As String = Path.Combine(Path.GetTempPath(), "moonlauncher-game-" & Guid.NewGuid().ToString("N"))
+    ''' <summary>The folder of the program that tests/FormDriver runs.</summary>
+    Protected Shared ReadOnly DriverFolder As String = Path.GetDirectoryName(GetType(FormTest).Assembly.Location)
     Private obj_WEB As Net.Sockets.TcpListener
+
+    ''' <summary>Runs the main form in a process of its own through tests/FormDriver, with the command line given.</summary>
+    Protected Shared Function StartDriver(ByVal str_COMMAND_LINE As String, ByVal bln_READ_OUTPUT As Boolean) As Process
+        Return Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(DriverFolder, "FormDriver.exe") & """ " & str_COMMAND_LINE) With {.UseShellExecute = False, .RedirectStandardOutput = bln_READ_OUTPUT})
+    End Function
 
     ''' <summary>Starts the web stand-in on the files that WriteFiles put into str_WEB.</summary>
     Protected Sub StartWeb()
@@ -172,7 +181,9 @@ Public MustInherit Class FormTest
     Public Overridable Sub Dispose() Implements IDisposable.Dispose
         lst_TIMERS.ForEach(Sub(t) t.Dispose())
         StopWeb()
-        If Directory.Exists(str_WEB) Then Directory.Delete(str_WEB, True)
+        For Each str_FOLDER As String In {str_WEB, str_GAME}
+            If Directory.Exists(str_FOLDER) Then Directory.Delete(str_FOLDER, True)
+        Next
         For Each obj_FORM As Form In Application.OpenForms.Cast(Of Form).ToArray()
             obj_FORM.Dispose()
         Next

@@ -3,8 +3,6 @@ Imports Microsoft.Win32
 Public Class LaunchTests
     Inherits FormTest
 
-    Private ReadOnly str_GAME As String = Path.Combine(Path.GetTempPath(), "moonlauncher-game-" & Guid.NewGuid().ToString("N"))
-
     ''' <summary>A game stand-in: a script with the game's file name that writes down its arguments.</summary>
     Private Sub WriteGame(ByVal str_FILE As String)
         WriteFiles(str_GAME, str_FILE & "=#!/bin/sh" & vbLf & "echo ""$*"" > ""$0.args""" & vbLf)
@@ -94,6 +92,5 @@ Public Class LaunchTests
         Using obj_KEY As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\\Valve\\Steam")
             obj_KEY.DeleteValue("SteamExe", False)
         End Using
-        If Directory.Exists(str_GAME) Then Directory.Delete(str_GAME, True)
     End Sub
 End Class

@@ -1,8 +1,6 @@
 Public Class PatchSwitchTests
     Inherits FormTest
 
-    Private ReadOnly str_GAME As String = Path.Combine(Path.GetTempPath(), "moonlauncher-cod2-" & Guid.NewGuid().ToString("N"))
-
     Private Function Switch(ByVal bln_TO_1_3 As Boolean) As String
         Dim str_MESSAGE As String = Nothing
         StartForm()
@@ -51,10 +49,5 @@ Public Class PatchSwitchTests
         Assert.Null(Switch(True))
         Assert.Equal("game", GameFile("CoD2MP_s.exe"))
         Assert.Equal("1.0", GetCoD2("Version"))
-    End Sub
-
-    Public Overrides Sub Dispose()
-        MyBase.Dispose()
-        If Directory.Exists(str_GAME) Then Directory.Delete(str_GAME, True)
     End Sub
 End Class

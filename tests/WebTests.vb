@@ -95,19 +95,18 @@ Public Class WebTests
 
     <Fact>
     Public Sub Upgrade_DownloadsUnpacksAndStartsSetup_ThenEnds()
-        Dim str_PROGRAM As String = Path.GetDirectoryName(GetType(WebTests).Assembly.Location)
         WriteMoonServers("v2.0.0")
         WriteUpgradeZip("Setup.exe=echo ""$0"" > ""$0.ran""")
         StartWeb()
         Try
-            Using obj_DRIVER As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(str_PROGRAM, "FormDriver.exe") & """") With {.UseShellExecute = False})
+            Using obj_DRIVER As Process = StartDriver("", False)
                 Dim bln_ENDED As Boolean = PumpUntil(Function() obj_DRIVER.HasExited, 30)
                 If Not bln_ENDED Then obj_DRIVER.Kill()
                 Assert.True(bln_ENDED)
             End Using
-            Assert.True(PumpUntil(Function() File.Exists(Path.Combine(str_PROGRAM, "Temp", "Setup.exe.ran")), 5))
+            Assert.True(PumpUntil(Function() File.Exists(Path.Combine(DriverFolder, "Temp", "Setup.exe.ran")), 5))
         Finally
-            If Directory.Exists(Path.Combine(str_PROGRAM, "Temp")) Then Directory.Delete(Path.Combine(str_PROGRAM, "Temp"), True)
+            If Directory.Exists(Path.Combine(DriverFolder, "Temp")) Then Directory.Delete(Path.Combine(DriverFolder, "Temp"), True)
         End Try
     End Sub
 End Class

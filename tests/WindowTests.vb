@@ -3,11 +3,10 @@ Public Class WindowTests
 
     ''' <summary>Starts the main form in a process of its own with the command line given and reads its window state.</summary>
     Private Function WindowStateAtStart(ByVal str_COMMAND_LINE As String) As String
-        Dim str_PROGRAM As String = Path.GetDirectoryName(GetType(WindowTests).Assembly.Location)
-        Using obj_DRIVER As Process = Process.Start(New ProcessStartInfo("mono", """" & Path.Combine(str_PROGRAM, "FormDriver.exe") & """ " & str_COMMAND_LINE) With {.UseShellExecute = False, .RedirectStandardOutput = True})
+        Using obj_DRIVER As Process = StartDriver(str_COMMAND_LINE, True)
             Dim str_STATE As String = obj_DRIVER.StandardOutput.ReadLine()
             obj_DRIVER.Kill()
-            File.Delete(Path.Combine(str_PROGRAM, "xnews.xml"))
+            File.Delete(Path.Combine(DriverFolder, "xnews.xml"))
             Return str_STATE
         End Using
     End Function

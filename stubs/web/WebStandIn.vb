@@ -33,8 +33,9 @@ Public Module WebStandIn
 
                 Dim str_PATH As String = New Uri(New Uri("http://localhost/"), str_REQUEST.Split(" "c)(1)).AbsolutePath
                 Dim str_FILE As String = Path.Combine(str_FOLDER, Uri.UnescapeDataString(str_PATH).TrimStart("/"c))
-                Dim byt_BODY() As Byte = If(File.Exists(str_FILE), File.ReadAllBytes(str_FILE), Encoding.ASCII.GetBytes("Not Found"))
-                Dim byt_HEAD() As Byte = Encoding.ASCII.GetBytes(If(File.Exists(str_FILE), "HTTP/1.0 200 OK", "HTTP/1.0 404 Not Found") & vbCrLf &
+                Dim bln_FOUND As Boolean = File.Exists(str_FILE)
+                Dim byt_BODY() As Byte = If(bln_FOUND, File.ReadAllBytes(str_FILE), Encoding.ASCII.GetBytes("Not Found"))
+                Dim byt_HEAD() As Byte = Encoding.ASCII.GetBytes(If(bln_FOUND, "HTTP/1.0 200 OK", "HTTP/1.0 404 Not Found") & vbCrLf &
                                                                  "Content-Length: " & byt_BODY.Length & vbCrLf & "Connection: close" & vbCrLf & vbCrLf)
                 obj_STREAM.Write(byt_HEAD, 0, byt_HEAD.Length)
                 obj_STREAM.Write(byt_BODY, 0, byt_BODY.Length)
