@@ -1078,6 +1078,11 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
             mstr_NEWS_ITEMS = SomeNews(1) & "    " & "♦" & "    " & SomeNews(2)
             WriteMoonNews(SomeNews)
 
+        Finally
+            If Not obj_XML Is Nothing Then
+                obj_XML.Close()
+            End If
+
         End Try
 
     End Sub

@@ -85,6 +85,25 @@ Public Class WebTests
     End Sub
 
     <Fact>
+    Public Sub News_ReadAtLoadAndAtTheMinute_LeavesConnectionsForTheUpgrade()
+        WriteFiles(str_WEB, "moonlauncher/patchswitchernews.xml=<NEWSLIST><NEWSITEM NEWS=""one""/></NEWSLIST>")
+        WriteMoonServers("v1.0.2")
+        WriteUpgradeZip("readme.txt=no setup here")
+        StartWeb()
+        StartForm()
+        ' The collection that runs within the minute forgets an unclosed reader, not its connection.
+        GC.Collect()
+        GC.WaitForPendingFinalizers()
+        Raise(Form.tmr_LOAD, "OnTick")
+        Assert.True(PumpUntil(Function() Form.btn_UPGRADE.Visible, 3))
+        Dim str_MESSAGE As String = Nothing
+        WhenMessage(Sub(m) str_MESSAGE = m)
+        Form.btn_UPGRADE.PerformClick()
+        Assert.True(PumpUntil(Function() str_MESSAGE IsNot Nothing, 5))
+        Assert.Equal("Failed to unzip new Version", str_MESSAGE)
+    End Sub
+
+    <Fact>
     Public Sub Upgrade_SameVersion_ShowsNoButton()
         WriteMoonServers("v1.0.1")
         StartWeb()
