@@ -94,10 +94,10 @@ Public Class IPBOX
                     str_buffer = ""
                 End If
             Next
-            ' Whatever follows the last dot lands here without a length check, since
+            ' Whatever follows the last dot lands here under the same length check, since
             ' TextBox.MaxLength limits typing only. Dots past the third reset the buffer, so
             ' "1.2.3.4.5" puts "5" here.
-            Me.txt_OCTET4.Text = str_buffer
+            Me.txt_OCTET4.Text = IIf(Len(str_buffer) <= 3, str_buffer, "0")
         End If
     End Sub
 #End Region
@@ -170,12 +170,11 @@ Public Class IPBOX
 
     ''' <summary>
     ''' Return codes are 0 for valid, 1 for above max, -1 for below min and -2 for empty while
-    ''' override is on. With override on, the range test is skipped. A non-empty box then falls
-    ''' through with no assignment and returns the Integer default 0. An empty box without override
-    ''' also returns 0, so a blank box is accepted while typing.
+    ''' override is on. A non-empty box is range-tested with or without override. An empty box
+    ''' without override returns 0, so a blank box is accepted while typing.
     ''' </summary>
     Private Function Validate_OCTET(ByVal int_MIN_VALUE As Integer, ByVal int_MAX_VALUE As Integer, ByVal bln_OVERRIDE As Boolean, ByRef obj_TEXT_BOX As TextBox) As Integer
-        If Len(obj_TEXT_BOX.Text) > 0 And Not bln_OVERRIDE Then
+        If Len(obj_TEXT_BOX.Text) > 0 Then
             ' Val reads only the leading digits and gives 0 for text it cannot read. The Long
             ' bounds arrive here narrowed to Integer.
             Dim int_CURRENT_VALUE As Integer = Val(obj_TEXT_BOX.Text)

@@ -136,6 +136,10 @@ Public Class ServerListTests
                                     Type(obj_BOX.Panel1, vbCr & "7" & vbCr & vbCr)
                                     str_IP = obj_BOX.IPText
                                     Assert.True(d.txt_GAME_PORT.Focused)
+                                    obj_BOX.SetEditIp("1.300.3.12345678901")
+                                    Assert.Equal("1.300.3.0", obj_BOX.IPText)
+                                    Assert.False(obj_BOX.ValidateIP())
+                                    Assert.Equal("1.255.3.0", obj_BOX.IPText)
                                     d.btn_CANCEL.PerformClick()
                                 End Sub)
         Form.btn_ADD.PerformClick()
