@@ -861,11 +861,8 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
 
                 Dim str_NAME As String = "Empty"
 
-                If Dir(str_DIRECTORY & "\FavoriteServers.xml") <> "" Then
-                    Kill(str_DIRECTORY & "\FavoriteServers.xml")
-                End If
-
-                obj_XML = New XmlTextWriter(str_DIRECTORY & "\FavoriteServers.xml", Nothing)
+                ' The list goes into a new file first, so that the old one stays until the new one is whole.
+                obj_XML = New XmlTextWriter(str_DIRECTORY & "\FavoriteServers.xml.new", Nothing)
 
                 With obj_XML
 
@@ -900,6 +897,11 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
                     obj_XML.Close()
                 End With
 
+                If Dir(str_DIRECTORY & "\FavoriteServers.xml") <> "" Then
+                    Kill(str_DIRECTORY & "\FavoriteServers.xml")
+                End If
+                Rename(str_DIRECTORY & "\FavoriteServers.xml.new", str_DIRECTORY & "\FavoriteServers.xml")
+
             Else
                 If Dir(str_DIRECTORY & "\FavoriteServers.xml") <> "" Then
                     Kill(str_DIRECTORY & "\FavoriteServers.xml")
@@ -907,10 +909,15 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
             End If
 
         Catch obj_EX As Exception
+            MessageBox.Show("Error saving FavoriteServers.xml" & vbCrLf & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         Finally
             If Not obj_XML Is Nothing Then
-                obj_XML.Close()
+                ' A write that failed fails again here; the Catch above has had it.
+                Try
+                    obj_XML.Close()
+                Catch obj_CLOSE_EX As Exception
+                End Try
             End If
 
         End Try
@@ -975,6 +982,7 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
             End If
 
         Catch obj_EX As Exception
+            MessageBox.Show("Error reading FavoriteServers.xml" & vbCrLf & Err.Description, "Error", MessageBoxButtons.OK, MessageBoxIcon.Error)
 
         Finally
             If Not obj_XML Is Nothing Then
@@ -1143,7 +1151,11 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
 
         Finally
             If Not obj_XML Is Nothing Then
-                obj_XML.Close()
+                ' A write that failed fails again here; the Catch above has had it.
+                Try
+                    obj_XML.Close()
+                Catch obj_CLOSE_EX As Exception
+                End Try
             End If
 
         End Try
