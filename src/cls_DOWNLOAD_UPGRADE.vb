@@ -21,7 +21,7 @@ Public Class cls_DOWNLOAD_UPGRADE
 
         Else
             Try
-                Kill(Application.StartupPath & "\Temp\*.*")
+                If Dir(Application.StartupPath & "\Temp\*.*") <> "" Then Kill(Application.StartupPath & "\Temp\*.*")
             Catch
                 RaiseEvent FileError()
             End Try
@@ -41,6 +41,8 @@ Public Class cls_DOWNLOAD_UPGRADE
             RaiseEvent DownloadComplete()
         Catch
             RaiseEvent DownloadError()
+        Finally
+            wClient.Dispose()
         End Try
     End Sub
 
