@@ -1440,8 +1440,8 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
                 If System.IO.Directory.Exists(str_CURRENT & "\CoD1.3") Then
 
                     Try
-                        CType(obj_FileSystem, Scripting.IFileSystem3).CopyFile(str_CURRENT & "\CoD1.3\*.*", str_PATH, True)
-                        CType(obj_FileSystem, Scripting.IFileSystem3).CopyFolder(str_CURRENT & "\CoD1.3\*.*", str_PATH, True)
+                        obj_FileSystem.CopyFile(str_CURRENT & "\CoD1.3\*.*", str_PATH, True)
+                        obj_FileSystem.CopyFolder(str_CURRENT & "\CoD1.3\*.*", str_PATH, True)
                         WriteCoD2Version("1.3")
                         MessageBox.Show("CoD2 switch to v1.3 successful.", "Patch switch successful", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Catch ex As Exception
@@ -1467,7 +1467,7 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
                             MessageBox.Show("Error deleting localized_english_iw11.iwd", "Error", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                         End Try
 
-                        CType(obj_FileSystem, Scripting.IFileSystem3).CopyFile(str_CURRENT & "\CoD1.0\*.*", str_PATH, True)
+                        obj_FileSystem.CopyFile(str_CURRENT & "\CoD1.0\*.*", str_PATH, True)
                         WriteCoD2Version("1.0")
                         MessageBox.Show("CoD2 switch to v1.0 successful.", "Patch switch successful", MessageBoxButtons.OK, MessageBoxIcon.Information)
                     Catch ex As Exception

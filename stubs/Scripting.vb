@@ -3,16 +3,9 @@
 Imports System.IO
 
 Namespace Global.Scripting
-    Public Interface IFileSystem3
-        Sub CopyFile(ByVal Source As String, ByVal Destination As String, Optional ByVal OverWriteFiles As Boolean = True)
-        Sub CopyFolder(ByVal Source As String, ByVal Destination As String, Optional ByVal OverWriteFiles As Boolean = True)
-    End Interface
-
     Public Class FileSystemObject
-        Implements IFileSystem3
-
         ''' <summary>Copies the files that Source names (its last part may be a wildcard) into the folder Destination.</summary>
-        Public Sub CopyFile(ByVal Source As String, ByVal Destination As String, Optional ByVal OverWriteFiles As Boolean = True) Implements IFileSystem3.CopyFile
+        Public Sub CopyFile(ByVal Source As String, ByVal Destination As String, Optional ByVal OverWriteFiles As Boolean = True)
             Dim str_SOURCE As String = Source.Replace("\"c, Path.DirectorySeparatorChar)
             Dim str_DESTINATION As String = Destination.Replace("\"c, Path.DirectorySeparatorChar)
             For Each str_FILE As String In Directory.GetFiles(Path.GetDirectoryName(str_SOURCE), Path.GetFileName(str_SOURCE))
@@ -21,7 +14,7 @@ Namespace Global.Scripting
         End Sub
 
         ''' <summary>Copies the folders that Source names (its last part may be a wildcard), with all they hold, into the folder Destination.</summary>
-        Public Sub CopyFolder(ByVal Source As String, ByVal Destination As String, Optional ByVal OverWriteFiles As Boolean = True) Implements IFileSystem3.CopyFolder
+        Public Sub CopyFolder(ByVal Source As String, ByVal Destination As String, Optional ByVal OverWriteFiles As Boolean = True)
             Dim str_SOURCE As String = Source.Replace("\"c, Path.DirectorySeparatorChar)
             Dim str_DESTINATION As String = Destination.Replace("\"c, Path.DirectorySeparatorChar)
             For Each str_FOLDER As String In Directory.GetDirectories(Path.GetDirectoryName(str_SOURCE), Path.GetFileName(str_SOURCE))
