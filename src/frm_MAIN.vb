@@ -752,7 +752,7 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
         Try
             Select Case str_GAME
                 Case "CS:SOURCE", "HL2DM", "DOD:SOURCE"
-                    obj_REGISTRY_KEY = Registry.CurrentUser.OpenSubKey("SOFTWARE\\Valve\\Steam", True)
+                    obj_REGISTRY_KEY = Registry.CurrentUser.OpenSubKey("SOFTWARE\Valve\Steam", True)
 
                     str_LOCATION = obj_REGISTRY_KEY.GetValue("SteamExe", "Missing")
                     str_LOCATION = str_LOCATION.Replace("/", "\")
@@ -761,17 +761,17 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
                     Return str_LOCATION
 
                 Case "BF1942", "DESERTCOMBAT"
-                    obj_REGISTRY_KEY = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\App Paths\\BF1942.exe", True)
+                    obj_REGISTRY_KEY = Registry.LocalMachine.OpenSubKey("SOFTWARE\Microsoft\Windows\CurrentVersion\App Paths\BF1942.exe", True)
                     Return obj_REGISTRY_KEY.GetValue("Path", "Missing")
 
                 Case "BF2"
-                    obj_REGISTRY_KEY = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Electronic Arts\\EA Games\\Battlefield 2", True)
+                    obj_REGISTRY_KEY = Registry.LocalMachine.OpenSubKey("SOFTWARE\Electronic Arts\EA Games\Battlefield 2", True)
 
                     str_LOCATION = obj_REGISTRY_KEY.GetValue("InstallDir", "Missing")
                     Return str_LOCATION
 
                 Case "COD2"
-                    obj_REGISTRY_KEY = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Activision\\Call of Duty 2", True)
+                    obj_REGISTRY_KEY = Registry.LocalMachine.OpenSubKey("SOFTWARE\Activision\Call of Duty 2", True)
 
                     str_LOCATION = obj_REGISTRY_KEY.GetValue("InstallPath", "Missing")
                     str_LOCATION = str_LOCATION.TrimEnd("\")
@@ -1390,7 +1390,7 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
         Dim obj_REGISTRY_KEY As RegistryKey
 
         Try
-            obj_REGISTRY_KEY = Registry.LocalMachine.OpenSubKey("SOFTWARE\\Activision\\Call of Duty 2")
+            obj_REGISTRY_KEY = Registry.LocalMachine.OpenSubKey("SOFTWARE\Activision\Call of Duty 2")
             If Not obj_REGISTRY_KEY Is Nothing Then
                 mobj_COD2_VERSION = obj_REGISTRY_KEY.GetValue("Version")
                 mobj_PATH = obj_REGISTRY_KEY.GetValue("MultiEXEString")
@@ -1404,7 +1404,7 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
         Dim obj_REGISTRY_KEY As RegistryKey
 
         Try
-            obj_REGISTRY_KEY = Registry.LocalMachine.CreateSubKey("SOFTWARE\\Activision\\Call of Duty 2")
+            obj_REGISTRY_KEY = Registry.LocalMachine.CreateSubKey("SOFTWARE\Activision\Call of Duty 2")
             If Not obj_REGISTRY_KEY Is Nothing Then
                 obj_REGISTRY_KEY.SetValue("Version", str_VERSION)
             End If

@@ -11,7 +11,7 @@ Public MustInherit Class FormTest
 
     Protected Shared ReadOnly Folder As String = Application.StartupPath
     ''' <summary>Spelled as the program spells it: Mono keeps one cached key for each spelling.</summary>
-    Private Const COD2_KEY As String = "SOFTWARE\\Activision\\Call of Duty 2"
+    Private Const COD2_KEY As String = "SOFTWARE\Activision\Call of Duty 2"
     Private ReadOnly lst_TIMERS As New List(Of Timer)
     Private ReadOnly lst_UNEXPECTED As New List(Of String)
     Protected Form As frm_MAIN

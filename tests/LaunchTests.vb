@@ -35,7 +35,7 @@ Public Class LaunchTests
     <Fact>
     Public Sub Launch_SteamGame_StartsSteamFromUpperCasedFolder()
         WriteGame("steam.exe")
-        SetRegistry(Registry.CurrentUser, "SOFTWARE\\Valve\\Steam", "SteamExe", str_GAME & "/steam.exe")
+        SetRegistry(Registry.CurrentUser, "SOFTWARE\Valve\Steam", "SteamExe", str_GAME & "/steam.exe")
         Launch("Alpha|CS:SOURCE|10.0.0.1|27015|")
         Assert.Equal("-applaunch 240 +connect 10.0.0.1:27015", Arguments("steam.exe"))
     End Sub
@@ -44,7 +44,7 @@ Public Class LaunchTests
     Public Sub Launch_BF2_RenamesIntroMovies()
         WriteGame("BF2.exe")
         WriteFiles(str_GAME, "mods/bf2/Movies/Dice.bik=1", "mods/bf2/Movies/EA.bik=1", "mods/bf2/Movies/Intro.bik=1", "mods/bf2/Movies/Legal.bik=1")
-        SetRegistry(Registry.LocalMachine, "SOFTWARE\\Electronic Arts\\EA Games\\Battlefield 2", "InstallDir", str_GAME)
+        SetRegistry(Registry.LocalMachine, "SOFTWARE\Electronic Arts\EA Games\Battlefield 2", "InstallDir", str_GAME)
         Launch("Alpha|BF2|10.0.0.1|16567|")
         Assert.Equal("+fullscreen 1 +joinServer 10.0.0.1 +port 16567", Arguments("BF2.exe"))
         Assert.Equal({"Quicklaunch_dice.bik", "Quicklaunch_EA.bik", "Quicklaunch_Intro.bik", "Quicklaunch_Legal.bik"},
@@ -89,7 +89,7 @@ Public Class LaunchTests
 
     Public Overrides Sub Dispose()
         MyBase.Dispose()
-        Using obj_KEY As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\\Valve\\Steam")
+        Using obj_KEY As RegistryKey = Registry.CurrentUser.CreateSubKey("SOFTWARE\Valve\Steam")
             obj_KEY.DeleteValue("SteamExe", False)
         End Using
     End Sub
