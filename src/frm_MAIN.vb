@@ -78,14 +78,10 @@ Public Class frm_MAIN
     End Function
     Protected Overloads Overrides Sub WndProc(ByRef m As Message)
         MyBase.WndProc(m)
-        Dim int_To_Integer As Integer
-        Dim obj_WPARAM As IntPtr
 
         Select Case m.Msg
             Case WM_USER
-                obj_WPARAM = m.WParam
-                int_To_Integer = obj_WPARAM.ToInt32
-                If int_To_Integer = WM_USER Then
+                If m.WParam.ToInt32 = WM_USER Then
                     Me.Show()
                     Me.WindowState = FormWindowState.Normal
                     Me.Activate()
