@@ -1163,7 +1163,7 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
         Dim obj_XML As XmlTextReader
         Dim str_DIRECTORY As String
         Dim obj_SERVER As cls_SERVER
-        Dim str_MOON_SERVER As cls_SERVER
+        Dim obj_MOON_SERVER_COPY As cls_SERVER
         Dim obj_MOON_SERVER As cls_SERVER
         Dim obj_MOON_NEW_SERVERS As Collection
 
@@ -1262,13 +1262,12 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
             If obj_MOON_NEW_SERVERS.Count > 0 Then
 
 
-                lng_COUNT = 0
                 For lng_COUNT = 1 To mcol_IP_LIST.Count
-                    obj_SERVER = CType(mcol_IP_LIST.Item(CObj(lng_COUNT)), cls_SERVER)
+                    obj_SERVER = CType(mcol_IP_LIST.Item(lng_COUNT), cls_SERVER)
                     If obj_SERVER.MoonServer Then
                         With obj_SERVER
                             Try
-                                obj_MOON_SERVER = CType(obj_MOON_NEW_SERVERS.Item(CObj(.ServerName)), cls_SERVER)
+                                obj_MOON_SERVER = CType(obj_MOON_NEW_SERVERS.Item(.ServerName), cls_SERVER)
                                 With obj_MOON_SERVER
                                     .Password = obj_SERVER.Password
                                     .UserPassword = obj_SERVER.UserPassword
@@ -1283,19 +1282,18 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
                 Next
 
                 For Each obj_SERVER In obj_MOON_NEW_SERVERS
-                    str_MOON_SERVER = New cls_SERVER
-                    str_MOON_SERVER = obj_SERVER.Clone
+                    obj_MOON_SERVER_COPY = obj_SERVER.Clone
                     Try
-                        mcol_IP_LIST.Add(str_MOON_SERVER, str_MOON_SERVER.ServerName)
+                        mcol_IP_LIST.Add(obj_MOON_SERVER_COPY, obj_MOON_SERVER_COPY.ServerName)
                     Catch obj_EX As Exception
                         If Err.Number = 457 Then
-                            With str_MOON_SERVER
+                            With obj_MOON_SERVER_COPY
                                 .Password = obj_SERVER.Password
                                 .UserPassword = obj_SERVER.UserPassword
                                 .UserName = obj_SERVER.UserName
                             End With
-                            mcol_IP_LIST.Remove(str_MOON_SERVER.ServerName)
-                            mcol_IP_LIST.Add(str_MOON_SERVER, str_MOON_SERVER.ServerName)
+                            mcol_IP_LIST.Remove(obj_MOON_SERVER_COPY.ServerName)
+                            mcol_IP_LIST.Add(obj_MOON_SERVER_COPY, obj_MOON_SERVER_COPY.ServerName)
                         End If
                     End Try
                 Next
@@ -1305,7 +1303,7 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
                     If obj_SERVER.MoonServer Then
                         With obj_SERVER
                             Try
-                                obj_MOON_SERVER = CType(obj_MOON_NEW_SERVERS.Item(CObj(.ServerName)), cls_SERVER)
+                                obj_MOON_SERVER = CType(obj_MOON_NEW_SERVERS.Item(.ServerName), cls_SERVER)
 
                             Catch obj_EX As Exception
                                 mcol_IP_LIST.Remove(obj_SERVER.ServerName)
