@@ -24,15 +24,15 @@ Public Class frm_MAIN
     Private mbln_LOADING As Boolean = True
     Private mint_TIMER_COUNT As Integer
     Private mobj_CONTEXT_MENU As ContextMenu
-    Private mobj_HASH1 As New MenuItem
-    Private mobj_HASH2 As New MenuItem
+    Private mobj_SEPARATOR1 As New MenuItem
+    Private mobj_SEPARATOR2 As New MenuItem
     Private mobj_CONNECT_MENU_ITEM As MenuItem
     Private mobj_UPGRADE As New MenuItem
     Private mbln_NEW_VERSION As Boolean
     Private mstr_NEW_UPGRADE_URL As String
     Private mstr_NEW_FILENAME As String
     Private mstr_NEW_VERSION As String
-    Private LogFile As System.Diagnostics.Process
+    Private mobj_RELEASE_NOTES As System.Diagnostics.Process
 
     Public Declare Function api_SHOW_WINDOW Lib "user32" Alias "ShowWindow" (ByVal hWnd As IntPtr, ByVal nCmdShow As Integer) As Boolean
     Private Declare Function api_SHELL_EXECUTE Lib "shell32.dll" Alias "ShellExecuteA" (ByVal hWnd As Integer, <Runtime.InteropServices.MarshalAs(Runtime.InteropServices.UnmanagedType.LPStr)> ByVal lpOperation As String, ByVal lpFile As String, ByVal lpParameters As String, ByVal lpDirectory As String, ByVal nShowCmd As Integer) As Integer
@@ -221,30 +221,30 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
         Try
             obj_SHELL = New System.Diagnostics.ProcessStartInfo()
             If File.Exists(Application.StartupPath & "\release.txt") Then
-                If Not LogFile Is Nothing Then
+                If Not mobj_RELEASE_NOTES Is Nothing Then
                     Try
-                        LogFile.Kill()
-                        LogFile.WaitForExit(2000)
+                        mobj_RELEASE_NOTES.Kill()
+                        mobj_RELEASE_NOTES.WaitForExit(2000)
                     Catch ex As Exception
                     Finally
-                        LogFile = Nothing
+                        mobj_RELEASE_NOTES = Nothing
                     End Try
                 End If
 
-                LogFile = New System.Diagnostics.Process
-                LogFile.EnableRaisingEvents = True
+                mobj_RELEASE_NOTES = New System.Diagnostics.Process
+                mobj_RELEASE_NOTES.EnableRaisingEvents = True
 
                 obj_SHELL.WindowStyle = ProcessWindowStyle.Minimized
                 obj_SHELL.FileName = "notepad.exe"
                 obj_SHELL.UseShellExecute = True
                 obj_SHELL.Arguments = Application.StartupPath & "\release.txt"
 
-                LogFile = System.Diagnostics.Process.Start(obj_SHELL)
+                mobj_RELEASE_NOTES = System.Diagnostics.Process.Start(obj_SHELL)
 
-                LogFile.WaitForInputIdle()
+                mobj_RELEASE_NOTES.WaitForInputIdle()
 
-                api_SET_PARENT(LogFile.MainWindowHandle.ToInt32, Me.Handle.ToInt32)
-                api_SHOW_WINDOW(LogFile.MainWindowHandle, SW_MAXIMIZE)
+                api_SET_PARENT(mobj_RELEASE_NOTES.MainWindowHandle.ToInt32, Me.Handle.ToInt32)
+                api_SHOW_WINDOW(mobj_RELEASE_NOTES.MainWindowHandle, SW_MAXIMIZE)
             Else
                 MessageBox.Show("Release.txt is missing. Please visit www.calvarexs.com for version information.", "Release.txt missing", MessageBoxButtons.OK, MessageBoxIcon.Error)
             End If
@@ -465,13 +465,13 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
     End Sub
     Private Sub tmr_LAUNCH_Tick(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tmr_LAUNCH.Tick
         Try
-            If Not LogFile Is Nothing Then
+            If Not mobj_RELEASE_NOTES Is Nothing Then
                 Try
-                    LogFile.Kill()
-                    LogFile.WaitForExit(1000)
+                    mobj_RELEASE_NOTES.Kill()
+                    mobj_RELEASE_NOTES.WaitForExit(1000)
                 Catch ex As Exception
                 Finally
-                    LogFile = Nothing
+                    mobj_RELEASE_NOTES = Nothing
                 End Try
             End If
 
@@ -570,7 +570,7 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
     Private Sub panel_ADVERTISEMENTS_MouseLeave(ByVal sender As Object, ByVal e As System.EventArgs) Handles panel_ADVERTISEMENTS.MouseLeave
         Advertisement3dOff()
     End Sub
-    Private Sub pic_DATEIT_Click_1(ByVal sender As Object, ByVal e As System.EventArgs) Handles pic_DATEIT.Click
+    Private Sub pic_DATEIT_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles pic_DATEIT.Click
         Process.Start("www.obsatro.com")
         Advertisement3dOff()
     End Sub
@@ -826,15 +826,15 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
             AddHandler mobj_CONNECT_MENU_ITEM.Click, AddressOf Me.Menu_Item_Click
         Next
 
-        mobj_HASH1.Text = "-"
-        mobj_CONTEXT_MENU.MenuItems.Add(mobj_HASH1)
+        mobj_SEPARATOR1.Text = "-"
+        mobj_CONTEXT_MENU.MenuItems.Add(mobj_SEPARATOR1)
 
         UpdateMoonServers = New MenuItem
         mobj_CONTEXT_MENU.MenuItems.Add(UpdateMoonServers)
         UpdateMoonServers.Text = "Update Moon Servers"
 
-        mobj_HASH2.Text = "-"
-        mobj_CONTEXT_MENU.MenuItems.Add(mobj_HASH2)
+        mobj_SEPARATOR2.Text = "-"
+        mobj_CONTEXT_MENU.MenuItems.Add(mobj_SEPARATOR2)
 
         ExitMenuItem = New MenuItem
         mobj_CONTEXT_MENU.MenuItems.Add(ExitMenuItem)
@@ -1170,8 +1170,8 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
         Dim lng_COUNT As Long
         Dim str_VERSION() As String
         Dim str_VERSION_TEMP As String
-        Dim obj_VERSION_XML_1 As System.Version
-        Dim obj_VERSION_XML_2 As System.Version
+        Dim obj_VERSION_XML As System.Version
+        Dim obj_VERSION_RUNNING As System.Version
 
         Try
             str_DIRECTORY = Application.StartupPath
@@ -1222,14 +1222,14 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
                                                 str_VERSION_TEMP = str_VERSION_TEMP.TrimStart("V")
                                                 str_VERSION = str_VERSION_TEMP.Split(".")
                                                 If UBound(str_VERSION) = 2 Then
-                                                    obj_VERSION_XML_1 = New System.Version(CInt(str_VERSION(0)), CInt(str_VERSION(1)), CInt(str_VERSION(2)))
+                                                    obj_VERSION_XML = New System.Version(CInt(str_VERSION(0)), CInt(str_VERSION(1)), CInt(str_VERSION(2)))
                                                     str_VERSION_TEMP = lbl_VERSION.Text.TrimStart("v")
                                                     str_VERSION_TEMP = str_VERSION_TEMP.TrimStart("V")
                                                     str_VERSION = str_VERSION_TEMP.Split(".")
                                                     If UBound(str_VERSION) = 2 Then
-                                                        obj_VERSION_XML_2 = New System.Version(CInt(str_VERSION(0)), CInt(str_VERSION(1)), CInt(str_VERSION(2)))
+                                                        obj_VERSION_RUNNING = New System.Version(CInt(str_VERSION(0)), CInt(str_VERSION(1)), CInt(str_VERSION(2)))
                                                         mstr_NEW_VERSION = .Value
-                                                        mbln_NEW_VERSION = obj_VERSION_XML_1.CompareTo(obj_VERSION_XML_2) > 0 And mstr_NEW_VERSION <> ""
+                                                        mbln_NEW_VERSION = obj_VERSION_XML.CompareTo(obj_VERSION_RUNNING) > 0 And mstr_NEW_VERSION <> ""
 
                                                     Else
                                                         mbln_NEW_VERSION = False
