@@ -93,7 +93,6 @@ Public Class frm_MAIN
     End Sub
     Private Sub ShellServer(ByRef obj_SERVER As cls_SERVER)
         Dim str_LOCATION As String
-        Dim str_LOCATION_CHECK As String
         Dim str_GAME As String
         Dim str_MOVIES_DIR As String
 
@@ -102,8 +101,7 @@ Public Class frm_MAIN
         str_LOCATION = GameLocation(obj_SERVER.Game)
         If UCase(str_LOCATION) <> "MISSING" Then
 
-            str_LOCATION_CHECK = lbl_IP.Text
-            If str_LOCATION_CHECK Like "*#.*#.*#.*#" Then
+            If lbl_IP.Text Like "*#.*#.*#.*#" Then
 
                 str_GAME = UCase(obj_SERVER.Game)
                 Select Case str_GAME
@@ -156,12 +154,11 @@ Public Class frm_MAIN
     Private Sub AddServer_Accepted(ByRef obj_FORM As Form, ByVal str_SERVER_NAME As String, ByVal str_IP As String, ByVal str_GAME_PORT As String, _
     ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Boolean)
         Dim obj_SERVER As cls_SERVER
-        Dim int_RESPONSE As Integer
 
         For Each obj_SERVER In mcol_IP_LIST
             With obj_SERVER
                 If UCase(.ServerName) = UCase(str_SERVER_NAME) Then
-                    int_RESPONSE = MessageBox.Show("Server name exists", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                    MessageBox.Show("Server name exists", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                     Exit Sub
                 End If
             End With
@@ -193,13 +190,12 @@ Public Class frm_MAIN
     Private Sub EditServer_Accepted(ByRef obj_FORM As Form, ByVal str_SERVER_NAME As String, ByVal str_IP As String, ByVal str_GAME_PORT As String, _
 ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Boolean)
 
-        Dim int_RESPONSE As Integer
         Dim obj_EXISTING_SERVER As cls_SERVER
 
         For Each obj_EXISTING_SERVER In mcol_IP_LIST
             With obj_EXISTING_SERVER
                 If (UCase(.ServerName) = UCase(str_SERVER_NAME) And (UCase(str_SERVER_NAME) <> UCase(ServerList.SelectedItem))) Then
-                    int_RESPONSE = MessageBox.Show("Server name exists", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
+                    MessageBox.Show("Server name exists", "Error", MessageBoxButtons.OK, MessageBoxIcon.Error, MessageBoxDefaultButton.Button1)
                     Exit Sub
                 End If
             End With
@@ -853,10 +849,6 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
 
             If mcol_IP_LIST.Count > 0 Then
 
-                int_COUNT = 0
-
-                Dim str_NAME As String = "Empty"
-
                 ' The list goes into a new file first, so that the old one stays until the new one is whole.
                 obj_XML = New XmlTextWriter(str_DIRECTORY & "\FavoriteServers.xml.new", Nothing)
 
@@ -1102,10 +1094,6 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
             str_DIRECTORY = Application.StartupPath
 
             If UBound(str_LIST) > 0 Then
-
-                int_COUNT = 0
-
-                Dim str_NAME As String = "Empty"
 
                 If Dir(str_DIRECTORY & "\xnews.xml") <> "" Then
                     Kill(str_DIRECTORY & "\xnews.xml")
