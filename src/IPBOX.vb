@@ -77,7 +77,7 @@ Public Class IPBOX
             Dim str_buffer As String = ""
             Dim i As Integer = 0
             For i = 0 To UBound(characters)
-                If CStr(characters(i)) <> "." Then
+                If characters(i) <> "." Then
                     str_buffer = str_buffer & characters(i)
                 Else
                     ocnt = ocnt + 1
@@ -250,7 +250,7 @@ Public Class IPBOX
                 txt = Me.txt_OCTET4
         End Select
         Select Case Asc(e.KeyChar)
-            Case 8
+            Case Asc(vbBack)
                 e.Handled = False
                 Exit Select
             Case Asc(".")
