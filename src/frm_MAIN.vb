@@ -227,9 +227,6 @@ ByVal str_GAME As String, ByVal str_PASSWORD As String, ByVal MoonServer As Bool
                     End Try
                 End If
 
-                mobj_RELEASE_NOTES = New System.Diagnostics.Process
-                mobj_RELEASE_NOTES.EnableRaisingEvents = True
-
                 obj_SHELL.WindowStyle = ProcessWindowStyle.Minimized
                 obj_SHELL.FileName = "notepad.exe"
                 obj_SHELL.UseShellExecute = True
